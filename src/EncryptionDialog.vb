@@ -1,0 +1,37 @@
+Public Class EncryptionDialog
+
+    Public Sub New()
+        MyBase.New()
+
+        'この呼び出しは Windows フォーム デザイナーで必要です。
+        InitializeComponent()
+
+        'InitializeComponent() 呼び出しの後で初期化を追加します。
+
+    End Sub
+
+    Private Sub cmdEncode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEncode.Click
+        Dim encryption As New Encryption
+        ' CInt throws on empty or non-numeric text, and nothing here catches it.
+        TextBox2.Text = encryption.Encode(CInt(TextBox1.Text))
+    End Sub
+
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        Me.Close()
+    End Sub
+
+    Private Sub cmdDecode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDecode.Click
+        Dim encryption As New Encryption
+        ' Decode throws when the code is shorter than three characters.
+        TextBox1.Text = CStr(encryption.Decode(TextBox2.Text))
+    End Sub
+
+    Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
+        With Me
+            .TextBox1.Text = String.Empty
+            .TextBox2.Text = String.Empty
+            ' Focus returns to the input box after clearing.
+            .TextBox1.Focus()
+        End With
+    End Sub
+End Class
