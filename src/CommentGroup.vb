@@ -283,7 +283,7 @@ Friend Class CommentGroup : Implements IGroup
     ''' <summary>
     ''' インデクサ
     ''' </summary>
-    Public ReadOnly Property Item(ByVal commentName As String) As Object
+    Public ReadOnly Property Item(ByVal commentName As String) As Object Implements IGroup.Item
         Get
             If Len(commentName) = 0 Then Throw New ArgumentNullException
 

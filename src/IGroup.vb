@@ -34,4 +34,6 @@ Public Interface IGroup
 	''' </summary>
 	''' <param name="expressLength"><seealso cref="BasicComment.CommentMarker"/></param>
 	Sub LimitLength(ByVal expressLength As Integer)
+	''' <summary>名前で項目を取得（無ければNothing）</summary>
+	ReadOnly Property Item(ByVal instanceName As String) As Object
 End Interface

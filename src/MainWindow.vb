@@ -386,7 +386,7 @@ Public Class MainWindow
 #Region " ヘルプ表示  Handler "
     Private Sub mnuShowHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuShowHelp.Click
 
-        ShowHelp(Me, "\CodeComments.chm")
+        Release.ShowHelp(Me, "\CodeComments.chm")
 
     End Sub
 #End Region

@@ -35,13 +35,13 @@ Friend Module SetupModule
   Friend Sub SetupPreset()
     ' This reads the recorded version before anything is saved, so the checks below compare
     ' against the previous install.
-    Dim userVersion As Long = GetVersionValue(GetUserVersion)
-    Dim newVersion As Long = GetVersionValue(GetVersion)
+    Dim userVersion As Long = GetVersionValue(Release.GetUserVersion)
+    Dim newVersion As Long = GetVersionValue(Release.GetVersion)
 
     ' The common sample group is created only on first install. The user group below is preset on
     ' every call.
-    If UserInstalled = False Then
-      SaveInstallDate()
+    If Shareware.UserInstalled = False Then
+      Shareware.SaveInstallDate()
 
       ' 共通プリセット
       ' 
@@ -79,7 +79,7 @@ Friend Module SetupModule
 
     ' The version is saved last and only when it rises, so it is never lowered.
     If newVersion > userVersion Then
-      SeveVersionInfo()
+      Release.SeveVersionInfo()
     End If
   End Sub
   Private Sub PresetCommonGroup()
@@ -93,7 +93,7 @@ Friend Module SetupModule
     ' Names and files are paired by index, so both arrays must stay the same length.
     For index As Integer = 0 To PresetCommentName.Length - 1
       Dim comments As Comment = comonGroup.Add(PresetCommentName(index))
-      comments.PathName = GetCallingPath() & SAMPLEFOLDER & PresetCommentFile(index)
+      comments.PathName = Release.GetCallingPath() & SAMPLEFOLDER & PresetCommentFile(index)
     Next index
     comonGroup.SaveSetting()
   End Sub
@@ -108,7 +108,7 @@ Friend Module SetupModule
 
     For index As Integer = 0 To PresetUserCommentName.Length - 1
       Dim comments As Comment = userGroup.Add(PresetUserCommentName(index))
-      comments.PathName = GetCallingPath() & SAMPLEFOLDER & PresetUserCommentFile(index)
+      comments.PathName = Release.GetCallingPath() & SAMPLEFOLDER & PresetUserCommentFile(index)
     Next index
     newUserGroup.SaveSetting()
   End Sub

@@ -280,7 +280,7 @@ Friend Class Union
     ''' <value>グループ名(キー)から値の取得</value>
     ''' <returns>コメントグループクラス</returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property Item(ByVal groupName As String) As Object
+    Public ReadOnly Property Item(ByVal groupName As String) As Object Implements IGroup.Item
         Get
             Dim element As CommentGroup
             Dim index As Integer = 0
