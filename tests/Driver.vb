@@ -1,0 +1,69 @@
+Imports System.Collections.Generic
+Imports System.Reflection
+Imports Microsoft.Win32
+
+''' <summary>
+''' Drives the program's modal forms from a timer on the UI thread: each form that opens on top
+''' while the action runs goes to the next step; message boxes are recorded and closed.
+''' </summary>
+Friend Class Driver
+    Private ReadOnly steps As New Queue(Of Action(Of Form))
+    Private ReadOnly seen As New List(Of Form)
+    Friend ReadOnly Messages As New List(Of String)
+    Private failure As Exception
+
+    Friend Shared Function Run(action As Action, ParamArray formSteps() As Action(Of Form)) As List(Of String)
+        Dim d As New Driver
+        For Each s In formSteps : d.steps.Enqueue(s) : Next
+        For Each f As Form In Application.OpenForms : d.seen.Add(f) : Next
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, AddressOf d.Tick
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        If d.failure IsNot Nothing Then Throw New Exception("a step failed", d.failure)
+        Assert.True(d.steps.Count = 0, "forms that never opened: " & d.steps.Count)
+        Return d.Messages
+    End Function
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms
+            If seen.Contains(f) OrElse Not f.Visible Then Continue For
+            seen.Add(f)
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+            ElseIf steps.Count > 0 Then
+                ' Handed on, not called here: the timer does not tick again while its handler runs.
+                f.BeginInvoke(New Action(Of Form, Action(Of Form))(AddressOf Go), f, steps.Dequeue())
+            End If
+            Exit For
+        Next
+    End Sub
+
+    ''' <summary>A failed step closes its form, so that the run goes on to the end and reports it.</summary>
+    Private Sub Go(f As Form, s As Action(Of Form))
+        Try
+            s(f)
+        Catch ex As Exception
+            If failure Is Nothing Then failure = ex
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Empties both registry hives of the program, then runs /Setup's presets.</summary>
+    Friend Shared Sub Fresh(Optional setup As Boolean = True)
+        Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\CodeComments", False)
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\CodeComments", False)
+        If setup Then CodeComments.SetupPreset()
+    End Sub
+
+    ''' <summary>Finds a control of the form by name, at any depth.</summary>
+    Friend Shared Function Ctl(Of T As Control)(f As Control, name As String) As T
+        Return DirectCast(f.Controls.Find(name, True)(0), T)
+    End Function
+End Class
