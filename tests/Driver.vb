@@ -31,15 +31,23 @@ Friend Class Driver
     End Function
 
     Private Sub Tick(sender As Object, e As EventArgs)
+        ' A message box goes first: the form under it may still be loading.
+        Dim boxes = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+        For Each f In boxes.Where(Function(b) b.Visible AndAlso Not seen.Contains(b))
+            seen.Add(f)
+            Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+            f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+        Next
+        If boxes.Count > 0 Then Return
         For Each f As Form In Application.OpenForms
             If seen.Contains(f) OrElse Not f.Visible Then Continue For
             seen.Add(f)
-            If f.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
-            ElseIf steps.Count > 0 Then
+            If steps.Count > 0 Then
                 ' Handed on, not called here: the timer does not tick again while its handler runs.
                 f.BeginInvoke(New Action(Of Form, Action(Of Form))(AddressOf Go), f, steps.Dequeue())
+            Else
+                If failure Is Nothing Then failure = New Exception("a form opened with no step for it: " & f.Text)
+                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
             End If
             Exit For
         Next
@@ -60,6 +68,12 @@ Friend Class Driver
         Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\CodeComments", False)
         Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\CodeComments", False)
         If setup Then CodeComments.SetupPreset()
+    End Sub
+
+    ''' <summary>Records an install date days ago, the way SaveInstallDate records today.</summary>
+    Friend Shared Sub Installed(daysAgo As Integer)
+        Dim code As String = New CodeComments.Encryption().Encode(CInt(Format(Today.AddDays(-daysAgo), "yyyyMMdd")))
+        CodeComments._ParametersEx.Save("Shareware", "InstalledDate", code)
     End Sub
 
     ''' <summary>Finds a control of the form by name, at any depth.</summary>
