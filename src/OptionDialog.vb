@@ -111,6 +111,11 @@ Friend Class OptionDialog : Inherits Form
 
             Call mcurrentUnion.SetItems(cmboParentItems)
         ElseIf TypeOf (currentGroup) Is CommentGroup Then
+            ' A group handed back by キャンセル takes the edited one's place in the union and the list,
+            ' so that 設定 saves it and not the dropped changes.
+            CType(currentGroup, CommentGroup).Order = mcurrentGroup.Order
+            mcurrentUnion.List(mcurrentUnion.List.IndexOf(mcurrentGroup)) = currentGroup
+            cmboParentItems.Items(cmboParentItems.Items.IndexOf(mcurrentGroup)) = currentGroup
             mcurrentGroup = CType(currentGroup, CommentGroup)
 
             Call mcurrentGroup.SetItems(cmboChildItems)

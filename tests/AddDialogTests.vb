@@ -1,0 +1,97 @@
+Public Class AddDialogTests
+    Public Sub New()
+        Driver.Fresh()
+    End Sub
+
+    Private Shared Function Items(f As Form) As String()
+        Return Driver.Ctl(Of ListBox)(f, "lstItems").Items.Cast(Of Object).Select(Function(i) i.ToString).ToArray()
+    End Function
+
+    Private Shared Sub Enter(f As Form, name As String, button As String)
+        Driver.Ctl(Of TextBox)(f, "tbxItemName").Text = name
+        Driver.Ctl(Of Button)(f, button).PerformClick()
+    End Sub
+
+    Private Shared Sub Pick(f As Form, name As String, button As String)
+        Dim list = Driver.Ctl(Of ListBox)(f, "lstItems")
+        list.SelectedIndex = Array.IndexOf(Items(f), name)
+        Driver.Ctl(Of Button)(f, button).PerformClick()
+    End Sub
+
+    ''' <summary>From the main window to the options, opened as often as asked.</summary>
+    Private Shared Function Options(opens As Integer, ParamArray steps() As Action(Of Form)) As List(Of String)
+        Dim all As New List(Of Action(Of Form)) From {
+            Sub(main)
+                For i As Integer = 1 To opens
+                    DirectCast(main, CodeComments.MainWindow).mnuSettingOptions.PerformClick()
+                Next
+                main.Close()
+            End Sub}
+        all.AddRange(steps)
+        Return Driver.Run(AddressOf CodeComments.Main, all.ToArray())
+    End Function
+
+    ''' <summary>An options step: opens the add/change dialog with the button, then saves with 設定.</summary>
+    Private Shared Function AddChange(button As String, shown As List(Of String())) As Action(Of Form)
+        Return Sub(f)
+                   Driver.Ctl(Of Button)(f, button).PerformClick()
+                   Dim combo = Driver.Ctl(Of ComboBox)(f, If(button = "cmdParentAdd", "cmboParentItems", "cmboChildItems"))
+                   shown.Add(combo.Items.Cast(Of Object).Select(Function(i) i.ToString).ToArray())
+                   Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
+               End Sub
+    End Function
+
+    Private Shared Sub Cancel(f As Form)
+        Enter(f, "捨て", "cmdAdd")
+        Driver.Ctl(Of Button)(f, "cmdCancel").PerformClick()
+    End Sub
+
+    <Fact> Public Sub GroupsAreAddedCopiedMovedAndDeletedAndCancelDropsChanges()
+        Dim shown As New List(Of String())
+        Dim messages = Options(2, AddChange("cmdParentAdd", shown),
+            Sub(f)
+                Enter(f, "  ", "cmdAdd")
+                Enter(f, "ユーザ設定", "cmdAdd")
+                Enter(f, "新規", "cmdAdd")
+                Driver.Ctl(Of ListBox)(f, "lstItems").SelectedIndex = 1
+                Enter(f, "写し", "cmdCopy")
+                Pick(f, "<<グループ共通>>", "cmdDelete")
+                Pick(f, "新規", "cmdDelete")
+                Pick(f, "写し", "cmdUp")
+                Pick(f, "<<グループ共通>>", "cmdDown")
+                Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
+            End Sub,
+            AddChange("cmdParentAdd", shown), AddressOf Cancel)
+        Assert.Equal({"既に登録済みの名前です", "共通の項目は削除できません"}, messages)
+        Assert.Equal({"写し", "<<グループ共通>>", "ユーザ設定"}, shown(0))
+        Dim saved As New CodeComments.Union
+        Assert.Equal(shown(0).OrderBy(Function(n) n), shown(1).OrderBy(Function(n) n))
+        Assert.Equal(shown(0).OrderBy(Function(n) n), saved.List.Cast(Of Object).Select(Function(g) g.ToString).OrderBy(Function(n) n))
+        Assert.Equal("サンプル", saved.Item("写し").ProjectName)
+        Assert.NotNull(saved.Item("写し").Item("クラス"))
+    End Sub
+
+    <Fact> Public Sub KindsAreAddedMovedAndDeletedAndCancelDropsChanges()
+        Dim shown As New List(Of String()), first As String = Nothing
+        Dim messages = Options(2, AddChange("cmdChildAdd", shown),
+            Sub(f)
+                first = Items(f)(0)
+                Enter(f, "メソッド", "cmdAdd")
+                Enter(f, "新種", "cmdAdd")
+                Pick(f, "新種", "cmdUp")
+                Pick(f, first, "cmdDelete")
+                Pick(f, Items(f)(0), "cmdDown")
+                Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
+            End Sub,
+            AddChange("cmdChildAdd", shown), AddressOf Cancel)
+        Assert.Equal({"既に登録済みの名前です"}, messages)
+        Assert.Equal(3, shown(0).Length)
+        Assert.Equal("新種", shown(0)(0))
+        Assert.DoesNotContain(first, shown(0))
+        Assert.Equal(shown(0).OrderBy(Function(n) n), shown(1).OrderBy(Function(n) n))
+        Dim list As New ListBox
+        Dim saved As New CodeComments.CommentGroup
+        saved.SetItems(list)
+        Assert.Equal(shown(0).OrderBy(Function(n) n), list.Items.Cast(Of Object).Select(Function(i) i.ToString).OrderBy(Function(n) n))
+    End Sub
+End Class
