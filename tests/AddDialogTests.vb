@@ -18,19 +18,6 @@ Public Class AddDialogTests
         Driver.Ctl(Of Button)(f, button).PerformClick()
     End Sub
 
-    ''' <summary>From the main window to the options, opened as often as asked.</summary>
-    Private Shared Function Options(opens As Integer, ParamArray steps() As Action(Of Form)) As List(Of String)
-        Dim all As New List(Of Action(Of Form)) From {
-            Sub(main)
-                For i As Integer = 1 To opens
-                    DirectCast(main, CodeComments.MainWindow).mnuSettingOptions.PerformClick()
-                Next
-                main.Close()
-            End Sub}
-        all.AddRange(steps)
-        Return Driver.Run(AddressOf CodeComments.Main, all.ToArray())
-    End Function
-
     ''' <summary>An options step: opens the add/change dialog with the button, then saves with 設定.</summary>
     Private Shared Function AddChange(button As String, shown As List(Of String())) As Action(Of Form)
         Return Sub(f)
@@ -48,7 +35,7 @@ Public Class AddDialogTests
 
     <Fact> Public Sub GroupsAreAddedCopiedMovedAndDeletedAndCancelDropsChanges()
         Dim shown As New List(Of String())
-        Dim messages = Options(2, AddChange("cmdParentAdd", shown),
+        Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(2), AddChange("cmdParentAdd", shown),
             Sub(f)
                 Enter(f, "  ", "cmdAdd")
                 Enter(f, "ユーザ設定", "cmdAdd")
@@ -73,7 +60,7 @@ Public Class AddDialogTests
 
     <Fact> Public Sub KindsAreAddedMovedAndDeletedAndCancelDropsChanges()
         Dim shown As New List(Of String()), first As String = Nothing
-        Dim messages = Options(2, AddChange("cmdChildAdd", shown),
+        Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(2), AddChange("cmdChildAdd", shown),
             Sub(f)
                 first = Items(f)(0)
                 Enter(f, "メソッド", "cmdAdd")

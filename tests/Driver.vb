@@ -76,6 +76,16 @@ Friend Class Driver
         CodeComments._ParametersEx.Save("Shareware", "InstalledDate", code)
     End Sub
 
+    ''' <summary>A main window step: opens the options as often as asked, then closes the window.</summary>
+    Friend Shared Function Options(opens As Integer) As Action(Of Form)
+        Return Sub(main)
+                   For i As Integer = 1 To opens
+                       DirectCast(main, CodeComments.MainWindow).mnuSettingOptions.PerformClick()
+                   Next
+                   main.Close()
+               End Sub
+    End Function
+
     ''' <summary>Finds a control of the form by name, at any depth.</summary>
     Friend Shared Function Ctl(Of T As Control)(f As Control, name As String) As T
         Return DirectCast(f.Controls.Find(name, True)(0), T)

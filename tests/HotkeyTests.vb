@@ -56,10 +56,7 @@ Public Class HotkeyTests
     <Fact> Public Sub OptionsAssignAnFKeyAndIgnoreOthers()
         Dim shown As New List(Of String)
         Dim messages = Driver.Run(AddressOf CodeComments.Main,
-            Sub(main)
-                DirectCast(main, CodeComments.MainWindow).mnuSettingOptions.PerformClick()
-                main.Close()
-            End Sub,
+            Driver.Options(1),
             Sub(f)
                 Driver.Ctl(Of TabControl)(f, "tabMain").SelectedIndex = 1
                 Dim key = Driver.Ctl(Of TextBox)(f, "tbxHotkeySetting")

@@ -21,10 +21,7 @@ Public Class TrialTests
         Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\CodeComments\CodeComments\Shareware")
 
         Dim messages = Driver.Run(AddressOf CodeComments.Main,
-            Sub(main)
-                DirectCast(main, CodeComments.MainWindow).mnuSettingOptions.PerformClick()
-                main.Close()
-            End Sub,
+            Driver.Options(1),
             Sub(f)
                 Driver.Ctl(Of Button)(f, "cmdParentAdd").PerformClick()
                 Driver.Ctl(Of Button)(f, "cmdChildAdd").PerformClick()
