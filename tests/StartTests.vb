@@ -21,4 +21,19 @@ Public Class StartTests
         Assert.Equal({"<<グループ共通>>", "ユーザ設定"}, groups)
         Assert.Equal("ユーザ設定", checkedGroup)
     End Sub
+
+    <Fact> Public Sub ASecondCopyIsRefused()
+        ' The runtime under this process's name, as the README's start runs the program under its own.
+        Dim runtime As String = IO.Path.Combine(IO.Path.GetTempPath(), Process.GetCurrentProcess().ProcessName)
+        IO.File.Copy("/usr/bin/mono-sgen", runtime, True)
+        Process.Start("chmod", "+x " & runtime).WaitForExit()
+        Using first As Process = Process.Start(runtime, GetType(CodeComments.MainWindow).Assembly.Location)
+            Try
+                Threading.Thread.Sleep(2000)
+                Assert.Equal({"このアプリケーションの複数起動はできません。"}, Driver.Run(AddressOf CodeComments.Main))
+            Finally
+                first.Kill()
+            End Try
+        End Using
+    End Sub
 End Class
