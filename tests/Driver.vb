@@ -76,12 +76,13 @@ Friend Class Driver
         CodeComments._ParametersEx.Save("Shareware", "InstalledDate", code)
     End Sub
 
-    ''' <summary>A main window step: opens the options as often as asked, then closes the window.</summary>
-    Friend Shared Function Options(opens As Integer) As Action(Of Form)
+    ''' <summary>A main window step: opens the options as often as asked, hands the window to last, then closes it.</summary>
+    Friend Shared Function Options(opens As Integer, Optional last As Action(Of CodeComments.MainWindow) = Nothing) As Action(Of Form)
         Return Sub(main)
                    For i As Integer = 1 To opens
                        DirectCast(main, CodeComments.MainWindow).mnuSettingOptions.PerformClick()
                    Next
+                   last?.Invoke(DirectCast(main, CodeComments.MainWindow))
                    main.Close()
                End Sub
     End Function

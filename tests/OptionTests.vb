@@ -5,32 +5,18 @@ Public Class OptionTests
         Driver.Fresh()
     End Sub
 
-    ''' <summary>Opens the options from the main window as often as asked, runs the steps, then hands the main window to last.</summary>
-    Private Shared Function Options(opens As Integer, last As Action(Of CodeComments.MainWindow), ParamArray steps() As Action(Of Form)) As List(Of String)
-        Dim all As New List(Of Action(Of Form))
-        all.Add(Sub(f)
-                    Dim w = DirectCast(f, CodeComments.MainWindow)
-                    For i As Integer = 1 To opens
-                        w.mnuSettingOptions.PerformClick()
-                    Next
-                    last(w)
-                    w.Close()
-                End Sub)
-        all.AddRange(steps)
-        Return Driver.Run(AddressOf CodeComments.Main, all.ToArray())
-    End Function
-
     Private Shared Function Union(w As CodeComments.MainWindow) As CodeComments.Union
         Return GetType(CodeComments.MainWindow).GetField("mcurrentUnion", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(w)
     End Function
 
     <Fact> Public Sub SettingsAreSavedReadBackAndOnTopAndEscApplyAtOnce()
         Dim readBack As New List(Of Object), onTop As Boolean, escCloses As Boolean
-        Dim messages = Options(2,
-            Sub(w)
-                onTop = w.TopMost
-                escCloses = w.CancelButton Is w.cmdClose
-            End Sub,
+        Dim messages = Driver.Run(AddressOf CodeComments.Main,
+            Driver.Options(2,
+                Sub(w)
+                    onTop = w.TopMost
+                    escCloses = w.CancelButton Is w.cmdClose
+                End Sub),
             Sub(f)
                 Driver.Ctl(Of TextBox)(f, "tbxAuthor").Text = "著者"
                 Driver.Ctl(Of CheckBox)(f, "chkMainWindowPasition").Checked = True
@@ -60,8 +46,8 @@ Public Class OptionTests
 
     <Fact> Public Sub CancelHandsBackTheSavedUnion()
         Dim author As String = Nothing
-        Dim messages = Options(1,
-            Sub(w) author = Union(w).GeneralGroup.Author,
+        Dim messages = Driver.Run(AddressOf CodeComments.Main,
+            Driver.Options(1, Sub(w) author = Union(w).GeneralGroup.Author),
             Sub(f)
                 Driver.Ctl(Of TextBox)(f, "tbxAuthor").Text = "変更"
                 Driver.Ctl(Of Button)(f, "cmdCancel").PerformClick()
@@ -72,8 +58,7 @@ Public Class OptionTests
 
     <Fact> Public Sub ATypedTemplatePathIsKeptByTheKind()
         Dim kind As String = Nothing
-        Dim messages = Options(1,
-            Sub(w) Return,
+        Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(1),
             Sub(f)
                 kind = Driver.Ctl(Of ComboBox)(f, "cmboChildItems").SelectedItem.ToString
                 Dim box = Driver.Ctl(Of TextBox)(f, "tbxTemplatePathName")
@@ -89,8 +74,7 @@ Public Class OptionTests
         Dim kind As String = Nothing, chooser As FileDialog = Nothing
         Dim chosen As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CodeComments.Union).Assembly.Location), "Sample", "ClassComments.txt")
         Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(chooser)
-        Dim messages = Options(1,
-            Sub(w) Return,
+        Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(1),
             Sub(f)
                 kind = Driver.Ctl(Of ComboBox)(f, "cmboChildItems").SelectedItem.ToString
                 chooser = DirectCast(f, CodeComments.OptionDialog).openFileDialog
