@@ -375,7 +375,8 @@ Friend Module Common
         Else
             With targetForm
                 ' The section is the form's type name, matching SaveWindowPosition. A non-numeric
-                ' stored value places the form at 0.
+                ' stored value places the form at 0. Manual keeps Mono from centring the form after Load.
+                .StartPosition = FormStartPosition.Manual
                 .Top = CInt(Val(_Parameters.GetValue(TypeName(targetForm), KEY_WINDOW_TOP)))
                 .Left = CInt(Val(_Parameters.GetValue(TypeName(targetForm), KEY_WINDOW_LEFT)))
             End With

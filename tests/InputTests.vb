@@ -35,6 +35,28 @@ Public Class InputTests
                      "' 作成：" & Format(Today, "yyyy/MM/dd") & " ゲストユーザ" & vbLf, Clipboard.GetText())
     End Sub
 
+    <Fact> Public Sub ASavedDialogPositionIsWhereTheNextDialogOpens()
+        CodeComments._InputDialogSaveStartPosition = True
+        Dim reopened As Drawing.Point
+        Dim messages = Driver.Run(AddressOf CodeComments.Main,
+            Sub(f)
+                Dim w = DirectCast(f, CodeComments.MainWindow)
+                w.cmdInput.PerformClick()
+                w.cmdInput.PerformClick()
+                w.Close()
+            End Sub,
+            Sub(f)
+                f.Location = New Drawing.Point(100, 600)
+                Driver.Ctl(Of Button)(f, "cmdClose").PerformClick()
+            End Sub,
+            Sub(f)
+                reopened = f.Location
+                f.Close()
+            End Sub)
+        Assert.Empty(messages)
+        Assert.Equal(New Drawing.Point(100, 600), reopened)
+    End Sub
+
     <Fact> Public Sub NoKindNoPathOrAMissingFileEachSayWhyAndOpenNoDialog()
         Dim union As New CodeComments.Union
         union.Add("空")
