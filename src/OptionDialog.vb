@@ -34,12 +34,14 @@ Friend Class OptionDialog : Inherits Form
         Dim dialog As New AddDialog(mcurrentUnion)
 
         dialog.ShowDialog(Me)
+        dialog.Dispose()
     End Sub
 
 
     Private Sub cmdChildAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChildAdd.Click
         Dim dialog As New AddDialog(mcurrentGroup)
         dialog.ShowDialog(Me)
+        dialog.Dispose()
 
     End Sub
 

@@ -60,6 +60,7 @@ Friend Class Release
         With oShareware
             .SetPassword(Me.Password)
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Sub
 

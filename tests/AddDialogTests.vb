@@ -34,9 +34,10 @@ Public Class AddDialogTests
     End Sub
 
     <Fact> Public Sub GroupsAreAddedCopiedMovedAndDeletedAndCancelDropsChanges()
-        Dim shown As New List(Of String())
+        Dim shown As New List(Of String()), dialog As Form = Nothing
         Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(2), AddChange("cmdParentAdd", shown),
             Sub(f)
+                dialog = f
                 Enter(f, "  ", "cmdAdd")
                 Enter(f, "ユーザ設定", "cmdAdd")
                 Enter(f, "新規", "cmdAdd")
@@ -50,6 +51,8 @@ Public Class AddDialogTests
             End Sub,
             AddChange("cmdParentAdd", shown), AddressOf Cancel)
         Assert.Equal({"既に登録済みの名前です", "共通の項目は削除できません"}, messages)
+        ' Left to the finalizer, a dialog that owned a message box lays itself out there and ends the program.
+        Assert.True(dialog.IsDisposed)
         Assert.Equal({"写し", "<<グループ共通>>", "ユーザ設定"}, shown(0))
         Dim saved As New CodeComments.Union
         Assert.Equal(shown(0).OrderBy(Function(n) n), shown(1).OrderBy(Function(n) n))
@@ -59,9 +62,10 @@ Public Class AddDialogTests
     End Sub
 
     <Fact> Public Sub KindsAreAddedMovedAndDeletedAndCancelDropsChanges()
-        Dim shown As New List(Of String()), first As String = Nothing
+        Dim shown As New List(Of String()), first As String = Nothing, dialog As Form = Nothing
         Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(2), AddChange("cmdChildAdd", shown),
             Sub(f)
+                dialog = f
                 first = Items(f)(0)
                 Enter(f, "メソッド", "cmdAdd")
                 Enter(f, "新種", "cmdAdd")
@@ -72,6 +76,7 @@ Public Class AddDialogTests
             End Sub,
             AddChange("cmdChildAdd", shown), AddressOf Cancel)
         Assert.Equal({"既に登録済みの名前です"}, messages)
+        Assert.True(dialog.IsDisposed)
         Assert.Equal(3, shown(0).Length)
         Assert.Equal("新種", shown(0)(0))
         Assert.DoesNotContain(first, shown(0))
