@@ -144,9 +144,12 @@ Public Class MainWindow
 
         ' オプションダイアログでグループ削除された場合は、コメント選択コンボを更新する
         ' 例外エリアに含まれてるか、グループ名情報が削除されたとき
+        ' 残っていれば、保存されたUnionの同名グループを対象とする
         Dim checkGroup As CommentGroup = mcurrentUnion.Item(mcurrentGroup.ToString)
         If IsNothing(checkGroup) Then
             mcurrentGroup = New CommentGroup
+        Else
+            mcurrentGroup = checkGroup
         End If
 
         BuildGroupMenu(mnuGroup)

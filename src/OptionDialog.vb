@@ -75,6 +75,7 @@ Friend Class OptionDialog : Inherits Form
 
 
         Call mcurrentUnion.SaveSetting()
+        Call mparentDialog.SetCurrentUnion(mcurrentUnion)
 
         Call Me.Close()
 

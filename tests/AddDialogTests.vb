@@ -61,6 +61,51 @@ Public Class AddDialogTests
         Assert.NotNull(saved.Item("写し").Item("クラス"))
     End Sub
 
+    Private Shared Sub TypePath(f As Form, kind As String, path As String)
+        Dim kinds = Driver.Ctl(Of ComboBox)(f, "cmboChildItems")
+        kinds.SelectedItem = kinds.Items.Cast(Of Object).First(Function(k) k.ToString = kind)
+        Dim box = Driver.Ctl(Of TextBox)(f, "tbxTemplatePathName")
+        box.Text = path
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+    <Fact> Public Sub AfterSaveTheMainWindowShowsTheSavedKindsAndPaths()
+        Dim kind As String = Nothing, path As String = Nothing, shown As New List(Of String())
+        Dim messages = Driver.Run(AddressOf CodeComments.Main,
+            Sub(main)
+                Dim w = DirectCast(main, CodeComments.MainWindow)
+                w.mnuSettingOptions.PerformClick()
+                path = w.cmboItems.Items.Cast(Of CodeComments.Comment).First(Function(k) k.ToString = kind).PathName
+                w.mnuGroup.MenuItems.Cast(Of MenuItem).First(Function(m) m.Text = "<<グループ共通>>").PerformClick()
+                For i = 1 To 2
+                    w.mnuSettingOptions.PerformClick()
+                    shown.Add(w.cmboItems.Items.Cast(Of Object).Select(Function(k) k.ToString).ToArray())
+                Next
+                w.Close()
+            End Sub,
+            Sub(f)
+                kind = Driver.Ctl(Of ComboBox)(f, "cmboChildItems").SelectedItem.ToString
+                TypePath(f, kind, "/other/Template.txt")
+                Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
+            End Sub,
+            AddChange("cmdChildAdd", New List(Of String())), AddressOf Cancel,
+            Sub(f)
+                Driver.Ctl(Of Button)(f, "cmdParentAdd").PerformClick()
+                Driver.Ctl(Of Button)(f, "cmdChildAdd").PerformClick()
+                TypePath(f, "遅れ", "/late/Template.txt")
+                Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
+            End Sub,
+            Sub(f) Driver.Ctl(Of Button)(f, "cmdCancel").PerformClick(),
+            Sub(f)
+                Enter(f, "遅れ", "cmdAdd")
+                Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
+            End Sub)
+        Assert.Empty(messages)
+        Assert.Equal("/other/Template.txt", path)
+        Assert.DoesNotContain("捨て", shown(0))
+        Assert.Contains("遅れ", shown(1))
+    End Sub
+
     <Fact> Public Sub KindsAreAddedMovedAndDeletedAndCancelDropsChanges()
         Dim shown As New List(Of String()), first As String = Nothing, dialog As Form = Nothing
         Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(2), AddChange("cmdChildAdd", shown),
