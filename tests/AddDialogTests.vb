@@ -61,14 +61,6 @@ Public Class AddDialogTests
         Assert.NotNull(saved.Item("写し").Item("クラス"))
     End Sub
 
-    Private Shared Sub TypePath(f As Form, kind As String, path As String)
-        Dim kinds = Driver.Ctl(Of ComboBox)(f, "cmboChildItems")
-        kinds.SelectedItem = kinds.Items.Cast(Of Object).First(Function(k) k.ToString = kind)
-        Dim box = Driver.Ctl(Of TextBox)(f, "tbxTemplatePathName")
-        box.Text = path
-        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
-    End Sub
-
     <Fact> Public Sub AfterSaveTheMainWindowShowsTheSavedKindsAndPaths()
         Dim kind As String = Nothing, path As String = Nothing, shown As New List(Of String())
         Dim messages = Driver.Run(AddressOf CodeComments.Main,
@@ -85,14 +77,14 @@ Public Class AddDialogTests
             End Sub,
             Sub(f)
                 kind = Driver.Ctl(Of ComboBox)(f, "cmboChildItems").SelectedItem.ToString
-                TypePath(f, kind, "/other/Template.txt")
+                Driver.TypePath(f, kind, "/other/Template.txt")
                 Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
             End Sub,
             AddChange("cmdChildAdd", New List(Of String())), AddressOf Cancel,
             Sub(f)
                 Driver.Ctl(Of Button)(f, "cmdParentAdd").PerformClick()
                 Driver.Ctl(Of Button)(f, "cmdChildAdd").PerformClick()
-                TypePath(f, "遅れ", "/late/Template.txt")
+                Driver.TypePath(f, "遅れ", "/late/Template.txt")
                 Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
             End Sub,
             Sub(f) Driver.Ctl(Of Button)(f, "cmdCancel").PerformClick(),

@@ -87,6 +87,15 @@ Friend Class Driver
                End Sub
     End Function
 
+    ''' <summary>An options step: chooses the kind and types its template path, then leaves the box as a user would.</summary>
+    Friend Shared Sub TypePath(f As Form, kind As String, path As String)
+        Dim kinds = Ctl(Of ComboBox)(f, "cmboChildItems")
+        kinds.SelectedItem = kinds.Items.Cast(Of Object).First(Function(k) k.ToString = kind)
+        Dim box = Ctl(Of TextBox)(f, "tbxTemplatePathName")
+        box.Text = path
+        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>Finds a control of the form by name, at any depth.</summary>
     Friend Shared Function Ctl(Of T As Control)(f As Control, name As String) As T
         Return DirectCast(f.Controls.Find(name, True)(0), T)

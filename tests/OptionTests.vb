@@ -61,9 +61,7 @@ Public Class OptionTests
         Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(1),
             Sub(f)
                 kind = Driver.Ctl(Of ComboBox)(f, "cmboChildItems").SelectedItem.ToString
-                Dim box = Driver.Ctl(Of TextBox)(f, "tbxTemplatePathName")
-                box.Text = "/typed/Template.txt"
-                GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+                Driver.TypePath(f, kind, "/typed/Template.txt")
                 Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
             End Sub)
         Assert.Empty(messages)
