@@ -105,6 +105,14 @@ Friend Class CommentGroup : Implements IGroup
 
         ' Removal is by key. A name that is not present makes the Collection throw.
         mcolComments.Remove(commentName)
+
+        ' Order values are rewritten to match the positions left, because Resort finds the
+        ' neighbour from Order and Add numbers the next comment from the count.
+        Dim intOrder As Int32 = 0
+        For Each objComment As Comment In mcolComments
+            objComment.Order = intOrder
+            intOrder += 1
+        Next
     End Sub
 
     ''' <summary>

@@ -173,6 +173,13 @@ Friend Class Union
                 index = index + 1
             Next
             mcommentGroups.RemoveAt(index)
+
+            Dim itemCount As Integer = 0
+            ' Renumbers Order to match the positions left, so the general group saves its place.
+            For Each element In mcommentGroups
+                element.Order = itemCount
+                itemCount += 1
+            Next
         End If
     End Sub
 
@@ -357,15 +364,14 @@ Friend Class Union
                 If Len(element.Name) = 0 Then
                     allowGeneralGroup = True
                 End If
+
+                ' Until the general group has been seen, the last place is left for it.
+                If allowGeneralGroup = False And expressLength <= 1 Then
+                    Exit For
+                End If
                 elementCollection.Add(element)
 
                 expressLength -= 1
-
-                ' Until the general group has been seen, the loop stops one item early to leave
-                ' room for it.
-                If allowGeneralGroup = False And expressLength - 1 <= 0 Then
-                    Exit For
-                End If
             End If
         Next
 
@@ -475,12 +481,17 @@ Friend Class Union
                 Throw New ArgumentOutOfRangeException
             Else
                 For Each item In mcommentGroups
-                    ' Matches on Name. If nothing matches, position equals Count and the Item call
-                    ' below throws.
+                    ' Matches on Name. If nothing matches, position equals Count and one of the
+                    ' checks below throws.
                     If item.Name = targetGroup.Name Then Exit For
                     position += 1
                 Next
 
+                ' Moving the first group back or the last group forward has no place to go, and
+                ' throws before the group is taken out of the list.
+                If position + moveDirection < 0 OrElse position + moveDirection >= mcommentGroups.Count Then
+                    Throw New ArgumentOutOfRangeException
+                End If
                 With mcommentGroups
                     renew = .Item(position)
                     .RemoveAt(position)
@@ -488,9 +499,7 @@ Friend Class Union
 
                 Select Case moveDirection
                     Case IGroup.Direction.MovePrivious
-                        ' The insert index is counted after removal. Moving the first group back
-                        ' or the last group forward gives an index outside the list, and Insert
-                        ' throws ArgumentOutOfRangeException.
+                        ' The insert index is counted after removal.
                         mcommentGroups.Insert(position - 1, renew)
                     Case IGroup.Direction.MoveNext
                         mcommentGroups.Insert(position + 1, renew)

@@ -99,7 +99,7 @@ Public Class AddDialogTests
     End Sub
 
     <Fact> Public Sub KindsAreAddedMovedAndDeletedAndCancelDropsChanges()
-        Dim shown As New List(Of String()), first As String = Nothing, dialog As Form = Nothing
+        Dim shown As New List(Of String()), first As String = Nothing, moved As String = Nothing, dialog As Form = Nothing
         Dim messages = Driver.Run(AddressOf CodeComments.Main, Driver.Options(2), AddChange("cmdChildAdd", shown),
             Sub(f)
                 dialog = f
@@ -108,19 +108,32 @@ Public Class AddDialogTests
                 Enter(f, "新種", "cmdAdd")
                 Pick(f, "新種", "cmdUp")
                 Pick(f, first, "cmdDelete")
-                Pick(f, Items(f)(0), "cmdDown")
+                ' After the delete, moving the new first kind down passes the one next to it.
+                moved = Items(f)(0)
+                Pick(f, moved, "cmdDown")
                 Driver.Ctl(Of Button)(f, "cmdSave").PerformClick()
             End Sub,
             AddChange("cmdChildAdd", shown), AddressOf Cancel)
         Assert.Equal({"既に登録済みの名前です"}, messages)
         Assert.True(dialog.IsDisposed)
         Assert.Equal(3, shown(0).Length)
-        Assert.Equal("新種", shown(0)(0))
+        Assert.Equal({"新種", moved}, shown(0).Take(2))
         Assert.DoesNotContain(first, shown(0))
         Assert.Equal(shown(0).OrderBy(Function(n) n), shown(1).OrderBy(Function(n) n))
         Dim list As New ListBox
         Dim saved As New CodeComments.CommentGroup
         saved.SetItems(list)
         Assert.Equal(shown(0).OrderBy(Function(n) n), list.Items.Cast(Of Object).Select(Function(i) i.ToString).OrderBy(Function(n) n))
+    End Sub
+
+    <Fact> Public Sub AfterARemovedGroupTheCommonGroupKeepsItsPlaceAndNoGroupMovesPastAnEnd()
+        Dim groups As New CodeComments.Union
+        groups.Add("新規")
+        groups.Resort(groups.GeneralGroup, CodeComments.IGroup.Direction.MoveNext)
+        groups.Remove("ユーザ設定")
+        groups.SaveSetting()
+        Assert.Equal({"<<グループ共通>>", "新規"}, New CodeComments.Union().List.Cast(Of Object).Select(Function(g) g.ToString))
+        Assert.Throws(Of ArgumentOutOfRangeException)(Sub() groups.Resort(groups.GeneralGroup, CodeComments.IGroup.Direction.MovePrivious))
+        Assert.Equal(2, groups.List.Count)
     End Sub
 End Class
