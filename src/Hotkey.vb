@@ -66,8 +66,9 @@ Public Class Hotkey
         End Select
 
         ' Nonzero means success. On failure the previous key and modifier stay current and False
-        ' is returned.
-        Dim ret As Integer = RegisterHotKey(hWnd, id, modifier, hKey)
+        ' is returned. The id is packed from the key and modifier being registered, as id packs
+        ' the current ones, so that id unregisters it afterwards.
+        Dim ret As Integer = RegisterHotKey(hWnd, CInt(hKey) + modifier * WM_USER, modifier, hKey)
         If ret Then
             currentKey = hKey
             currentModifier = modifier

@@ -34,6 +34,9 @@ Public Class HotkeyTests
         Dim again As New CodeComments.Hotkey()
         Assert.True(again.LoadRegister(New IntPtr(7)))
         Assert.True(again.Unregiter(New IntPtr(7), again.id))
+        Dim other As New CodeComments.Hotkey()
+        Assert.True(other.Register(New IntPtr(7), Keys.F12, CodeComments.Hotkey.KeyModifiers.Control))
+        Assert.True(other.Unregiter(New IntPtr(7), other.id))
     End Sub
 
     <Fact> Public Sub AKeyHeldElsewhereIsReportedAndTheWindowWorksOn()
