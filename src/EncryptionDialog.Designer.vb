@@ -107,7 +107,7 @@ Partial Class EncryptionDialog
         'DialogEncryption
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 13)
-        Me.CancelButton = Me.cmdClear
+        Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(347, 93)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.cmdClear, Me.cmdCancel, Me.cmdDecode, Me.Label2, Me.Label1, Me.TextBox2, Me.TextBox1, Me.cmdEncode})
         Me.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))

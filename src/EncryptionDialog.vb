@@ -12,8 +12,12 @@ Public Class EncryptionDialog
 
     Private Sub cmdEncode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEncode.Click
         Dim encryption As New Encryption
-        ' CInt throws on empty or non-numeric text, and nothing here catches it.
-        TextBox2.Text = encryption.Encode(CInt(TextBox1.Text))
+        Try
+            ' CInt throws on empty or non-numeric text, which is shown in a message box.
+            TextBox2.Text = encryption.Encode(CInt(TextBox1.Text))
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
@@ -22,8 +26,13 @@ Public Class EncryptionDialog
 
     Private Sub cmdDecode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDecode.Click
         Dim encryption As New Encryption
-        ' Decode throws when the code is shorter than three characters.
-        TextBox1.Text = CStr(encryption.Decode(TextBox2.Text))
+        Try
+            ' Decode throws when the code is shorter than three characters, which is shown in a
+            ' message box.
+            TextBox1.Text = CStr(encryption.Decode(TextBox2.Text))
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click

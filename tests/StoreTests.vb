@@ -47,5 +47,12 @@ Public Class StoreTests
             f.cmdCancel.PerformClick()
             Assert.False(f.Visible)
         End Using
+        Dim messages = Driver.Run(Sub() Call New CodeComments.EncryptionDialog().ShowDialog(),
+            Sub(f)
+                Driver.Ctl(Of Button)(f, "cmdEncode").PerformClick()
+                Driver.Ctl(Of Button)(f, "cmdDecode").PerformClick()
+                f.Close()
+            End Sub)
+        Assert.Equal(2, messages.Count)
     End Sub
 End Class
