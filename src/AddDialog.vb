@@ -217,7 +217,7 @@ Friend Class AddDialog
             Exit Sub
         End If
 
-        pGroup.Copy(Me.CurrentObject.Name, Me.tbxItemName.Text)
+        pGroup.Copy(Me.CurrentObject.Name, Trim(Me.tbxItemName.Text))
 
         Me.mcurrentObject = Nothing
         Me.mcurrentGroup.SetItems(Me.lstItems)

@@ -141,13 +141,14 @@ Friend Module Common
                 Return False
             Else
                 If (IO.File.Exists(expressComment.PathName)) = True Then
-                    Dim inputDialog As New InputDialog(expressComment)
+                    Using inputDialog As New InputDialog(expressComment)
 
-                    If inputDialog.ShowDialog = DialogResult.OK Then
-                        Return True
-                    Else
-                        Return False
-                    End If
+                        If inputDialog.ShowDialog = DialogResult.OK Then
+                            Return True
+                        Else
+                            Return False
+                        End If
+                    End Using
                 Else
                     MsgBox("コメントのテンプレートファイルが見つかりません" & vbCrLf & "ファイル名：" & expressComment.PathName, MsgBoxStyle.Exclamation)
                     Return False
@@ -160,9 +161,10 @@ Friend Module Common
         If IsNothing(currentUnion) = True Then
             Throw New ArgumentNullException
         Else
-            Dim optionDialog As New OptionDialog(currentUnion)
+            Using optionDialog As New OptionDialog(currentUnion)
 
-            Return optionDialog.ShowDialog()
+                Return optionDialog.ShowDialog()
+            End Using
         End If
     End Function
 

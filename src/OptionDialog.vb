@@ -192,7 +192,7 @@ Friend Class OptionDialog : Inherits Form
                 tbxTemplatePathName.Text = .FileName
                 mcurrentComment.PathName = .FileName
                 previousPath = .FileName
-                previousPath = System.IO.Path.GetFullPath(previousPath)
+                previousPath = System.IO.Path.GetDirectoryName(previousPath)
             End If
 
         End With
