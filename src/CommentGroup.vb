@@ -237,14 +237,14 @@ Friend Class CommentGroup : Implements IGroup
             strGroupPath = TypeName(Me)
             mParameters.Save(strGroupPath, KEY_ORDER, CStr(Order))
         Else
-            strGroupPath = GetType(Union).Name & "\" & Name
+            strGroupPath = GetType(Union).Name & DELIMITER_PATH & Name
         End If
 
         With mParameters
             .Save(strGroupPath, KEY_COMMENTMARKER, CommentMarker)
             .Save(strGroupPath, KEY_PROJECTNAME, ProjectName)
             .Save(strGroupPath, KEY_AUTHOR, Author)
-            strGroupPath = strGroupPath & "\" & SECTION_COMMENTNAME
+            strGroupPath = strGroupPath & DELIMITER_PATH & SECTION_COMMENTNAME
             ' The comment section is cleared first so that comments removed or renamed since
             ' the last save do not remain.
             .DeleteSection(strGroupPath)
@@ -266,7 +266,7 @@ Friend Class CommentGroup : Implements IGroup
         If Len(Name) = 0 Then
             Return TypeName(Me)
         Else
-            Return GetType(Union).Name & "\" & Name
+            Return GetType(Union).Name & DELIMITER_PATH & Name
         End If
     End Function
 
@@ -275,7 +275,7 @@ Friend Class CommentGroup : Implements IGroup
     ''' </summary>
     Private Function GetCommentNames() As String()
 
-        Dim strSection As String = GetSectionName() & "\" & SECTION_COMMENTNAME
+        Dim strSection As String = GetSectionName() & DELIMITER_PATH & SECTION_COMMENTNAME
         Return mParameters.GetAllKeys(strSection)
 
     End Function
@@ -284,7 +284,7 @@ Friend Class CommentGroup : Implements IGroup
     ''' </summary>
     Private Function GetPathName(ByVal commentName As String) As String
         If Len(commentName) = 0 Then Throw New ArgumentNullException
-        Dim strSection As String = GetSectionName() & "\" & SECTION_COMMENTNAME
+        Dim strSection As String = GetSectionName() & DELIMITER_PATH & SECTION_COMMENTNAME
 
         Return mParameters.GetValue(strSection, commentName)
     End Function

@@ -360,7 +360,7 @@ Public Class MainWindow
 #Region " ウィンドウ位置記録フラグプロパティ "
     Private ReadOnly Property SaveStartPosition() As Boolean
         Get
-            Dim value As String = _Parameters.GetValue(TypeName(Me), "SaveStartPosition")
+            Dim value As String = _Parameters.GetValue(TypeName(Me), KEY_WINDOW_SAVESTARTPOSITION)
             ' An empty value means False. Other text is converted to Boolean by implicit VB
             ' conversion, so "True", "False" and numbers are accepted.
             If Len(value) = 0 Then Return False
