@@ -127,8 +127,8 @@ Public Class Comment : Implements IComment
         Dim strStartTag As String
         Dim strEndTag As String
         With targetElement
-            strStartTag = .StartTag.ToString
-            strEndTag = .EndTag.ToString
+            strStartTag = .StartTag
+            strEndTag = .EndTag
 
             intLengthBeginTag = Len(strStartTag)
             intLengthTag = Len(strEndTag)

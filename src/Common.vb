@@ -205,15 +205,8 @@ Friend Module Common
     ''' <remarks></remarks>
     Public ReadOnly Property _ParametersEx() As ParametersRegistryEX
         Get
-            Const INITIALIZE_DEFAULT As Boolean = True
-            Dim responseObject As ParametersRegistryEX = Nothing
-
             ' A new instance is created on every read.
-            If IsNothing(responseObject) = INITIALIZE_DEFAULT Then
-                responseObject = New ParametersRegistryEX
-            End If
-
-            Return responseObject
+            Return New ParametersRegistryEX
         End Get
     End Property
 
@@ -223,15 +216,8 @@ Friend Module Common
     ''' <remarks></remarks>
     Public ReadOnly Property _Parameters() As ParametersRegistry
         Get
-            Const INITIALIZE_DEFAULT As Boolean = True
-            Dim responseObject As ParametersRegistry = Nothing
-
-            If IsNothing(responseObject) = INITIALIZE_DEFAULT Then
-                ' Every settings read and write in this module builds a new ParametersRegistry.
-                responseObject = New ParametersRegistry
-            End If
-
-            Return responseObject
+            ' Every settings read and write in this module builds a new ParametersRegistry.
+            Return New ParametersRegistry
         End Get
     End Property
 

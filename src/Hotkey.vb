@@ -117,8 +117,7 @@ Public Class Hotkey
             Dim ret As IntPtr
             ' Key code in the high word and modifiers in the low word, the layout WM_HOTKEY uses
             ' for its lParam. F5 with Control gives &H740002.
-            Dim tempint As IntPtr = New IntPtr((CInt(currentKey) * &H10000) + CInt(currentModifier))
-            ret = tempint
+            ret = New IntPtr((CInt(currentKey) * &H10000) + CInt(currentModifier))
             Trace.WriteLine("Hotkey.lParam; ")
             Return ret
         End Get
@@ -139,8 +138,6 @@ Public Class Hotkey
     ''' pending until the button is clicked.
     ''' </summary>
     Private Sub KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles parentTextBox.KeyDown
-        Dim tempTextBox As TextBox = CType(sender, TextBox)
-
         Select Case e.KeyCode
             Case Keys.F1, Keys.F2, Keys.F3, Keys.F4, Keys.F5, Keys.F6, Keys.F7, Keys.F8, Keys.F9, Keys.F10, Keys.F11, Keys.F12
                 tempKeyEventArgs = e

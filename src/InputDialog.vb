@@ -13,10 +13,8 @@ Public Class InputDialog
     Private mcurrentComment As Comment
 
     Sub New(ByVal expressComment As Comment)
-        Dim I_AM_CONTINUING As Boolean = True
-
         ' This throws before InitializeComponent, so no controls are created.
-        If IsNothing(expressComment) = I_AM_CONTINUING Then
+        If IsNothing(expressComment) Then
             Throw New ArgumentNullException
         End If
         mcurrentComment = expressComment
@@ -49,8 +47,6 @@ Public Class InputDialog
     End Sub
 
     Private Sub InputDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim I_AM_CONTINUING As Boolean = True
-
         'テキストボックスを非表示
         With Me
             .TextBox1.Hide()
@@ -60,7 +56,7 @@ Public Class InputDialog
         End With
 
         'ダイアログの起動座標を記録・設定する
-        If _InputDialogSaveStartPosition = I_AM_CONTINUING Then
+        If _InputDialogSaveStartPosition Then
             Call SetWindowPosition(Me)
         End If
         'Acceptボタンの有効/無効を設定
@@ -73,9 +69,8 @@ Public Class InputDialog
     End Sub
 
     Private Sub ChangeAcceptButton(ByVal setValue As Boolean)
-        Dim I_AM_CONTINUING As Boolean = True
         ' False removes the Enter-key default set in the designer, so Enter no longer copies.
-        If setValue = I_AM_CONTINUING Then
+        If setValue Then
             Me.AcceptButton = cmdClipSend
         Else
             Me.AcceptButton = Nothing
@@ -83,11 +78,9 @@ Public Class InputDialog
     End Sub
 
     Private Sub InputDialog_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
-        Dim I_AM_CONTINUING As Boolean = True
-
         ' This is the same flag as in Load, so the position is saved only when it is also
         ' restored.
-        If _InputDialogSaveStartPosition = I_AM_CONTINUING Then
+        If _InputDialogSaveStartPosition Then
             Call SaveWindowPosition(Me)
         End If
 
