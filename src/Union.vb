@@ -439,12 +439,8 @@ Friend Class Union
             For Each group In mcommentGroups
                 With group
                     If Len(.Name) = 0 Then
-                        If Len(.Name) <> 0 Then
-                            Throw New ArgumentNullException
-                        Else
-                            foundGroup = group
-                            Exit For
-                        End If
+                        foundGroup = group
+                        Exit For
                     End If
                 End With
             Next
