@@ -19,20 +19,20 @@ Partial Class EncryptionDialog
     Friend WithEvents cmdEncode As System.Windows.Forms.Button
     Friend WithEvents cmdClear As System.Windows.Forms.Button
     Friend WithEvents cmdDecode As System.Windows.Forms.Button
-    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblCode As System.Windows.Forms.Label
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents tbxNumber As System.Windows.Forms.TextBox
+    Friend WithEvents lblNumber As System.Windows.Forms.Label
+    Friend WithEvents tbxCode As System.Windows.Forms.TextBox
     ' メモ : 以下のプロシージャは Windows フォーム デザイナーで必要です。
     ' Windows フォーム デザイナーを使用して変更できます。  
     ' コード エディタを使って変更しないで下さい。
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.cmdEncode = New System.Windows.Forms.Button
-        Me.TextBox1 = New System.Windows.Forms.TextBox
-        Me.TextBox2 = New System.Windows.Forms.TextBox
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.Label2 = New System.Windows.Forms.Label
+        Me.tbxNumber = New System.Windows.Forms.TextBox
+        Me.tbxCode = New System.Windows.Forms.TextBox
+        Me.lblNumber = New System.Windows.Forms.Label
+        Me.lblCode = New System.Windows.Forms.Label
         Me.cmdDecode = New System.Windows.Forms.Button
         Me.cmdCancel = New System.Windows.Forms.Button
         Me.cmdClear = New System.Windows.Forms.Button
@@ -46,39 +46,39 @@ Partial Class EncryptionDialog
         Me.cmdEncode.TabIndex = 2
         Me.cmdEncode.Text = "暗号化"
         '
-        'TextBox1
+        'tbxNumber
         '
-        Me.TextBox1.Location = New System.Drawing.Point(70, 5)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(190, 20)
-        Me.TextBox1.TabIndex = 1
-        Me.TextBox1.Text = ""
+        Me.tbxNumber.Location = New System.Drawing.Point(70, 5)
+        Me.tbxNumber.Name = "tbxNumber"
+        Me.tbxNumber.Size = New System.Drawing.Size(190, 20)
+        Me.tbxNumber.TabIndex = 1
+        Me.tbxNumber.Text = ""
         '
-        'TextBox2
+        'tbxCode
         '
-        Me.TextBox2.Location = New System.Drawing.Point(70, 30)
-        Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(190, 20)
-        Me.TextBox2.TabIndex = 7
-        Me.TextBox2.Text = ""
+        Me.tbxCode.Location = New System.Drawing.Point(70, 30)
+        Me.tbxCode.Name = "tbxCode"
+        Me.tbxCode.Size = New System.Drawing.Size(190, 20)
+        Me.tbxCode.TabIndex = 7
+        Me.tbxCode.Text = ""
         '
-        'Label1
+        'lblNumber
         '
-        Me.Label1.Location = New System.Drawing.Point(5, 5)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(60, 20)
-        Me.Label1.TabIndex = 0
-        Me.Label1.Text = "入力値"
-        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblNumber.Location = New System.Drawing.Point(5, 5)
+        Me.lblNumber.Name = "lblNumber"
+        Me.lblNumber.Size = New System.Drawing.Size(60, 20)
+        Me.lblNumber.TabIndex = 0
+        Me.lblNumber.Text = "入力値"
+        Me.lblNumber.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label2
+        'lblCode
         '
-        Me.Label2.Location = New System.Drawing.Point(5, 30)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(60, 20)
-        Me.Label2.TabIndex = 6
-        Me.Label2.Text = "出力"
-        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblCode.Location = New System.Drawing.Point(5, 30)
+        Me.lblCode.Name = "lblCode"
+        Me.lblCode.Size = New System.Drawing.Size(60, 20)
+        Me.lblCode.TabIndex = 6
+        Me.lblCode.Text = "出力"
+        Me.lblCode.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'cmdDecode
         '
@@ -109,7 +109,7 @@ Partial Class EncryptionDialog
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 13)
         Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(347, 93)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.cmdClear, Me.cmdCancel, Me.cmdDecode, Me.Label2, Me.Label1, Me.TextBox2, Me.TextBox1, Me.cmdEncode})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.cmdClear, Me.cmdCancel, Me.cmdDecode, Me.lblCode, Me.lblNumber, Me.tbxCode, Me.tbxNumber, Me.cmdEncode})
         Me.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Name = "DialogEncryption"
         Me.Text = "暗号化テスト"

@@ -14,7 +14,7 @@ Public Class EncryptionDialog
         Dim encryption As New Encryption
         Try
             ' CInt throws on empty or non-numeric text, which is shown in a message box.
-            TextBox2.Text = encryption.Encode(CInt(TextBox1.Text))
+            tbxCode.Text = encryption.Encode(CInt(tbxNumber.Text))
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
@@ -29,7 +29,7 @@ Public Class EncryptionDialog
         Try
             ' Decode throws when the code is shorter than three characters, which is shown in a
             ' message box.
-            TextBox1.Text = CStr(encryption.Decode(TextBox2.Text))
+            tbxNumber.Text = CStr(encryption.Decode(tbxCode.Text))
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
@@ -37,10 +37,10 @@ Public Class EncryptionDialog
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
         With Me
-            .TextBox1.Text = String.Empty
-            .TextBox2.Text = String.Empty
+            .tbxNumber.Text = String.Empty
+            .tbxCode.Text = String.Empty
             ' Focus returns to the input box after clearing.
-            .TextBox1.Focus()
+            .tbxNumber.Focus()
         End With
     End Sub
 End Class

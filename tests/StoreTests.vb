@@ -35,15 +35,15 @@ Public Class StoreTests
     <Fact> Public Sub TheEncryptionDialogEncodesDecodesAndClears()
         Using f As New CodeComments.EncryptionDialog
             f.Show()
-            f.TextBox1.Text = "20261216"
+            f.tbxNumber.Text = "20261216"
             f.cmdEncode.PerformClick()
-            Dim encoded As String = f.TextBox2.Text
-            f.TextBox1.Text = ""
+            Dim encoded As String = f.tbxCode.Text
+            f.tbxNumber.Text = ""
             f.cmdDecode.PerformClick()
             Assert.NotEqual("", encoded)
-            Assert.Equal("20261216", f.TextBox1.Text)
+            Assert.Equal("20261216", f.tbxNumber.Text)
             f.cmdClear.PerformClick()
-            Assert.Equal({"", ""}, {f.TextBox1.Text, f.TextBox2.Text})
+            Assert.Equal({"", ""}, {f.tbxNumber.Text, f.tbxCode.Text})
             f.cmdCancel.PerformClick()
             Assert.False(f.Visible)
         End Using
