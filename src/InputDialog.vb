@@ -87,13 +87,13 @@ Public Class InputDialog
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
-        Dim buf As Control
+        Dim eachControl As Control
 
         ' Only direct children are checked, so text boxes inside nested containers are not
         ' cleared.
-        For Each buf In Me.Controls
-            If TypeOf buf Is TextBox Then
-                buf.Text = String.Empty
+        For Each eachControl In Me.Controls
+            If TypeOf eachControl Is TextBox Then
+                eachControl.Text = String.Empty
             End If
         Next
     End Sub

@@ -99,9 +99,9 @@ Friend Module SetupModule
   End Sub
   Private Sub PresetUserGroup()
     Dim userGroup As CommentGroup
-    Dim newUserGroup As New Union
+    Dim currentUnion As New Union
     ' Only the first name in PresetUserGroupName is used.
-    userGroup = newUserGroup.Add(PresetUserGroupName(0))
+    userGroup = currentUnion.Add(PresetUserGroupName(0))
     With userGroup
       .ProjectName = PRESET_USER_PROJECT
     End With
@@ -110,7 +110,7 @@ Friend Module SetupModule
       Dim comments As Comment = userGroup.Add(PresetUserCommentName(index))
       comments.PathName = Release.GetCallingPath() & SAMPLEFOLDER & PresetUserCommentFile(index)
     Next index
-    newUserGroup.SaveSetting()
+    currentUnion.SaveSetting()
   End Sub
   Private Sub PresetHotkey()
     Const KEY As Keys = Keys.F11

@@ -465,7 +465,7 @@ Friend Class Union
     ''' <remarks></remarks>
     Public Sub Resort(ByVal targetGroup As IComment, ByVal moveDirection As IGroup.Direction) Implements IGroup.Resort
         Const THROW_NULL As Boolean = True
-        Dim renew As CommentGroup
+        Dim movedGroup As CommentGroup
         Dim item As CommentGroup
         Dim position As Integer = 0
 
@@ -489,16 +489,16 @@ Friend Class Union
                     Throw New ArgumentOutOfRangeException
                 End If
                 With mcommentGroups
-                    renew = .Item(position)
+                    movedGroup = .Item(position)
                     .RemoveAt(position)
                 End With
 
                 Select Case moveDirection
                     Case IGroup.Direction.MovePrivious
                         ' The insert index is counted after removal.
-                        mcommentGroups.Insert(position - 1, renew)
+                        mcommentGroups.Insert(position - 1, movedGroup)
                     Case IGroup.Direction.MoveNext
-                        mcommentGroups.Insert(position + 1, renew)
+                        mcommentGroups.Insert(position + 1, movedGroup)
                     Case Else
                         Throw New ArgumentOutOfRangeException
                 End Select
