@@ -191,8 +191,7 @@ Friend Class OptionDialog : Inherits Form
             If (.ShowDialog() = DialogResult.OK) Then
                 tbxTemplatePathName.Text = .FileName
                 mcurrentComment.PathName = .FileName
-                previousPath = .FileName
-                previousPath = System.IO.Path.GetDirectoryName(previousPath)
+                previousPath = System.IO.Path.GetDirectoryName(.FileName)
             End If
 
         End With

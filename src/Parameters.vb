@@ -125,10 +125,7 @@ Public Class ParametersRegistry
         ' GetAllSettings yields rows of (key, value), or Nothing when the section has no values.
         sKeys = GetAllSettings(Parameter.GetProjectName(), sectionName)
 
-        Dim bRet As Boolean
-        bRet = IsNothing(sKeys)
-
-        If bRet = True Then
+        If IsNothing(sKeys) = True Then
             ' An empty or missing section gives Nothing, not an empty array.
             Return Nothing
         Else
