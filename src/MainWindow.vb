@@ -135,12 +135,13 @@ Public Class MainWindow
 
 #Region " オプションメニュークリック "
     Private Sub mnuSettingOptions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSettingOptions.Click
-        Dim setting As New OptionDialog(mcurrentUnion)
+        Using setting As New OptionDialog(mcurrentUnion)
 
-        ' コメントオプションを表示
-        If setting.ShowDialog(Me) <> DialogResult.OK Then
-            Exit Sub
-        End If
+            ' コメントオプションを表示
+            If setting.ShowDialog(Me) <> DialogResult.OK Then
+                Exit Sub
+            End If
+        End Using
 
         ' オプションダイアログでグループ削除された場合は、コメント選択コンボを更新する
         ' 例外エリアに含まれてるか、グループ名情報が削除されたとき

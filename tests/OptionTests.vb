@@ -45,15 +45,17 @@ Public Class OptionTests
     End Sub
 
     <Fact> Public Sub CancelHandsBackTheSavedUnion()
-        Dim author As String = Nothing
+        Dim author As String = Nothing, dialog As Form = Nothing
         Dim messages = Driver.Run(AddressOf CodeComments.Main,
             Driver.Options(1, Sub(w) author = Union(w).GeneralGroup.Author),
             Sub(f)
+                dialog = f
                 Driver.Ctl(Of TextBox)(f, "tbxAuthor").Text = "変更"
                 Driver.Ctl(Of Button)(f, "cmdCancel").PerformClick()
             End Sub)
         Assert.Empty(messages)
         Assert.Equal("ゲストユーザ", author)
+        Assert.True(dialog.IsDisposed)
     End Sub
 
     <Fact> Public Sub ATypedTemplatePathIsKeptByTheKind()
